@@ -109,6 +109,7 @@ Partial Class TorlaTor
         '
         'tstxtAdd
         '
+        Me.tstxtAdd.TextBox.MinimumSize = New System.Drawing.Size(80, 0)
         Me.tstxtAdd.Name = "tstxtAdd"
         Me.tstxtAdd.Size = New System.Drawing.Size(80, 25)
         Me.tstxtAdd.ToolTipText = "Item to add"

@@ -164,9 +164,9 @@ Public Class TorlaTor
             End If
             If openfiledialog.ShowDialog = DialogResult.OK Then
                 PopulateListbox(openfiledialog.FileName, lstList, True)
-                ' Splitting on the backslash keeps only the file name, so "C:\lists\bots.txt" with
+                ' Splitting on \ or / keeps only the file name, so "C:\lists\bots.txt" with
                 ' group name "Bots" and 12 entries shows "Bots - bots.txt (12)".
-                Dim strSplit() As String = openfiledialog.FileName.Split("\")
+                Dim strSplit() As String = openfiledialog.FileName.Split("\"c, "/"c)
                 gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & _
                               " (" & lstList.Items.Count & ")"
             End If
@@ -190,7 +190,7 @@ Public Class TorlaTor
         Try
             ' This overload raises no completion event and leaves _strInitialDirectory unchanged.
             PopulateListbox(strPath, lstList, True)
-            Dim strSplit() As String = strPath.Split("\")
+            Dim strSplit() As String = strPath.Split("\"c, "/"c)
             gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & _
                           " (" & lstList.Items.Count & ")"
 
@@ -215,7 +215,7 @@ Public Class TorlaTor
             End If
             If openfiledialog.ShowDialog = DialogResult.OK Then
                 PopulateListbox(openfiledialog.FileName, lstList, False)
-                Dim strSplit() As String = openfiledialog.FileName.Split("\")
+                Dim strSplit() As String = openfiledialog.FileName.Split("\"c, "/"c)
                 gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstList.Items.Count & ")"
             End If
             ' Rebuilding after the load makes the plain copy match every entry in the box, old and
@@ -269,7 +269,7 @@ Public Class TorlaTor
                 'update the displayed list
                 strTemp = savefiledialog.FileName
 
-                Dim strSplit() As String = strTemp.Split("\")
+                Dim strSplit() As String = strTemp.Split("\"c, "/"c)
 
                 gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstList.Items.Count & ")"
             End If
@@ -396,7 +396,7 @@ Public Class TorlaTor
         ReDim _strBotData(strImportData.Length - 1)
         For i = 0 To (strImportData.Length - 1)
             lstList.Items.Add(strImportData(i))
-            _strBotData(i) = lstList.Items(i)
+            _strBotData(i) = strImportData(i)
         Next
 
         ' The title shows no file name and no count after an import.

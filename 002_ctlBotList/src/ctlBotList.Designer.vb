@@ -108,6 +108,7 @@ Partial Class ctlBotList
         '
         'tstxtAdd
         '
+        Me.tstxtAdd.TextBox.MinimumSize = New System.Drawing.Size(80, 0)
         Me.tstxtAdd.Name = "tstxtAdd"
         Me.tstxtAdd.Size = New System.Drawing.Size(80, 25)
         Me.tstxtAdd.ToolTipText = "Item to add"

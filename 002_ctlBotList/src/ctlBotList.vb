@@ -120,7 +120,7 @@ Public Class ctlBotList
                 PopulateListbox(FileDialogBox.FileName, lstBots, True)
                 ' The last piece of the split path is the file name, e.g. "C:\lists\a.txt" gives
                 ' "a.txt" and a title like "Bots - a.txt (12)".
-                filename = FileDialogBox.FileName.Split("\")
+                filename = FileDialogBox.FileName.Split("\"c, "/"c)
                 gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
@@ -138,7 +138,7 @@ Public Class ctlBotList
         Try
             PopulateListbox(strPath, lstBots, True)
             Dim filename() As String
-            filename = strPath.Split("\")
+            filename = strPath.Split("\"c, "/"c)
             gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -159,7 +159,7 @@ Public Class ctlBotList
 
             If FileDialogBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 PopulateListbox(FileDialogBox.FileName, lstBots, False)
-                filename = FileDialogBox.FileName.Split("\")
+                filename = FileDialogBox.FileName.Split("\"c, "/"c)
                 gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
@@ -205,7 +205,7 @@ Public Class ctlBotList
                 ' Closing the writer first flushes its buffered text into the stream.
                 sw.Close()
                 fs.Close()
-                filename = SaveFileBox.FileName.Split("\")
+                filename = SaveFileBox.FileName.Split("\"c, "/"c)
                 gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
@@ -335,7 +335,7 @@ Public Class ctlBotList
 
         For iCount As Integer = 0 To strImportData.Length - 1
             lstBots.Items.Add(strImportData(iCount))
-            _strBotData(iCount) = CStr(lstBots.Items(iCount))
+            _strBotData(iCount) = strImportData(iCount)
         Next
 
         gbBots.Text = _strGroupName & " - Imported Data"
