@@ -171,9 +171,9 @@ Public Class TorlaTor
                               " (" & lstList.Items.Count & ")"
             End If
 
-            ' This runs after the dialog even when it was cancelled, and the completion event is
-            ' raised either way.
-            _strInitialDirectory = openfiledialog.FileName
+            ' The next dialog starts in the chosen file's folder; a cancelled dialog has no file name
+            ' and leaves the folder as it was. The completion event is raised either way.
+            If openfiledialog.FileName <> "" Then _strInitialDirectory = Path.GetDirectoryName(openfiledialog.FileName)
             RaiseEvent OpenReplaceComplete()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -221,7 +221,7 @@ Public Class TorlaTor
             ' Rebuilding after the load makes the plain copy match every entry in the box, old and
             ' new, in display order.
             rebuildIndex()
-            _strInitialDirectory = openfiledialog.FileName
+            If openfiledialog.FileName <> "" Then _strInitialDirectory = Path.GetDirectoryName(openfiledialog.FileName)
 
             RaiseEvent OpenAddComplete()
         Catch ex As Exception
@@ -273,7 +273,7 @@ Public Class TorlaTor
 
                 gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstList.Items.Count & ")"
             End If
-            _strInitialDirectory = savefiledialog.FileName
+            If savefiledialog.FileName <> "" Then _strInitialDirectory = Path.GetDirectoryName(savefiledialog.FileName)
             RaiseEvent SaveComplete()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -330,6 +330,7 @@ Public Class TorlaTor
             If bAddReplace Then
                 'remove all existing items
                 lstBox.Items.Clear()
+                ReDim _strBotData(-1)
                 temp = 0
             End If
 
@@ -441,11 +442,14 @@ Public Class TorlaTor
 
     Public Function Delete(ByVal strValue As String) As Boolean
         Try
-            ' Only the first entry equal to strValue is removed.
+            ' Only the first entry equal to strValue is removed; True tells that there was one.
+            Dim bFound As Boolean = lstList.Items.Contains(strValue)
             lstList.Items.Remove(strValue)
             rebuildIndex()
+            Return bFound
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            Return False
         End Try
     End Function
 
@@ -493,8 +497,8 @@ Public Class TorlaTor
         Try
             SyncLock _OLock
                 If lstList.Items.Count > 0 Then
-                    ' Stepping back from the first entry wraps to the last.
-                    If lstList.SelectedIndex = 0 Then
+                    ' Stepping back from the first entry, or from no selection, wraps to the last.
+                    If lstList.SelectedIndex <= 0 Then
                         lstList.SelectedIndex = lstList.Items.Count - 1
                     Else
                         lstList.SelectedIndex -= 1

@@ -124,7 +124,7 @@ Public Class ctlBotList
                 gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
-            _strInitialDirectory = FileDialogBox.FileName
+            If FileDialogBox.FileName <> "" Then _strInitialDirectory = IO.Path.GetDirectoryName(FileDialogBox.FileName)
             ' Raised whether or not the dialog returned OK.
             RaiseEvent OpenReplaceComplete()
 
@@ -167,7 +167,7 @@ Public Class ctlBotList
             ' alike. It also rewrites the title to the count-only form, replacing the file-name
             ' title set just above.
             rebuildIndex()
-            _strInitialDirectory = FileDialogBox.FileName
+            If FileDialogBox.FileName <> "" Then _strInitialDirectory = IO.Path.GetDirectoryName(FileDialogBox.FileName)
             RaiseEvent OpenAddComplete()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -209,7 +209,7 @@ Public Class ctlBotList
                 gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
-            _strInitialDirectory = SaveFileBox.FileName
+            If SaveFileBox.FileName <> "" Then _strInitialDirectory = IO.Path.GetDirectoryName(SaveFileBox.FileName)
             RaiseEvent SaveComplete()
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
@@ -276,14 +276,18 @@ Public Class ctlBotList
     End Sub
 
     ''' <summary>
-    ''' Removes only the first item equal to strValue; no match leaves the list unchanged.
+    ''' Removes only the first item equal to strValue; no match leaves the list unchanged and
+    ''' returns False.
     ''' </summary>
     Public Function Delete(ByVal strValue As String) As Boolean
         Try
+            Dim bFound As Boolean = lstBots.Items.Contains(strValue)
             lstBots.Items.Remove(strValue)
             rebuildIndex()
+            Return bFound
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
+            Return False
         End Try
     End Function
 
@@ -299,6 +303,7 @@ Public Class ctlBotList
             ' True replaces the list, False appends to it.
             If bAddReplace = True Then
                 lstBox.Items.Clear()
+                ReDim _strBotData(-1)
                 iCounter = 0
             End If
 
@@ -400,8 +405,9 @@ Public Class ctlBotList
         Try
             SyncLock _OLock
                 If lstBots.Items.Count <= 0 Then Exit Sub
-                ' Wraps from the first index to the last, e.g. with 5 items index 0 moves to 4.
-                If lstBots.SelectedIndex = 0 Then
+                ' Wraps from the first index, or from no selection, to the last, e.g. with 5 items
+                ' index 0 moves to 4.
+                If lstBots.SelectedIndex <= 0 Then
                     lstBots.SelectedIndex = lstBots.Items.Count - 1
                 Else
                     lstBots.SelectedIndex -= 1
