@@ -81,7 +81,7 @@ Public Class TorlaTor
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ctlBotList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub TorlaTor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Docking to the top keeps the group box at the control's full width.
         Me.gbList.Dock = DockStyle.Top
 
@@ -243,7 +243,6 @@ Public Class TorlaTor
                 savefiledialog.InitialDirectory = _strInitialDirectory
             End If
 
-            Dim strTemp As String
             Dim i As Integer
             If savefiledialog.ShowDialog = DialogResult.OK Then
 
@@ -267,9 +266,7 @@ Public Class TorlaTor
                 streamw1.Close()
                 fstream1.Close()
                 'update the displayed list
-                strTemp = savefiledialog.FileName
-
-                Dim strSplit() As String = strTemp.Split("\"c, "/"c)
+                Dim strSplit() As String = savefiledialog.FileName.Split("\"c, "/"c)
 
                 gbList.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstList.Items.Count & ")"
             End If
@@ -318,20 +315,20 @@ Public Class TorlaTor
     ''' Populates the specified listbox from the specified file
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub PopulateListbox(ByVal openFileDialog_filename As String, ByVal lstBox As ListBox, ByVal bAddReplace As Boolean)
-        Dim temp As Integer
+    Private Sub PopulateListbox(ByVal strFileName As String, ByVal lstBox As ListBox, ByVal bReplace As Boolean)
+        Dim iCounter As Integer
 
         Try
-            temp = 0
+            iCounter = 0
             ' FileShare.Read lets other readers open the file while it loads but blocks writers.
-            Dim fstream1 As New FileStream(openFileDialog_filename, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim fstream1 As New FileStream(strFileName, FileMode.Open, FileAccess.Read, FileShare.Read)
             Dim streamr1 As New StreamReader(fstream1)
 
-            If bAddReplace Then
+            If bReplace Then
                 'remove all existing items
                 lstBox.Items.Clear()
                 ReDim _strBotData(-1)
-                temp = 0
+                iCounter = 0
             End If
 
             'populate and store existing list
@@ -339,11 +336,11 @@ Public Class TorlaTor
 
                 ' The copy grows by one slot per line read, so in replace mode _strBotData stays
                 ' the same length as the entries loaded so far.
-                ReDim Preserve _strBotData(temp)
+                ReDim Preserve _strBotData(iCounter)
                 lstBox.Items.Add(streamr1.ReadLine)
                 'List of bots for searching be ID
-                _strBotData(temp) = lstBox.Items(temp)
-                temp = temp + 1
+                _strBotData(iCounter) = lstBox.Items(iCounter)
+                iCounter = iCounter + 1
             End While
 
             ' Selecting the first entry after a load means the step methods start from the top.
@@ -411,9 +408,9 @@ Public Class TorlaTor
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub Delete()
-        Dim temp As Integer
+        Dim index As Integer
         Try
-            temp = lstList.SelectedIndex
+            index = lstList.SelectedIndex
             ' DeleteComplete is still raised when nothing was selected.
             If lstList.SelectedIndex = -1 Then
                 'No items
@@ -422,14 +419,14 @@ Public Class TorlaTor
                 ' After removal the selection moves to the previous entry. Removing the first
                 ' entry keeps index 0, which now holds the next entry, or clears the selection
                 ' when the list is empty.
-                If temp = 0 Then
+                If index = 0 Then
                     If lstList.Items.Count = 0 Then
                         lstList.SelectedIndex = -1
                     Else
                         lstList.SelectedIndex = 0
                     End If
                 Else
-                    lstList.SelectedIndex = temp - 1
+                    lstList.SelectedIndex = index - 1
                 End If
             End If
             rebuildIndex()
@@ -517,12 +514,9 @@ Public Class TorlaTor
     ''' </summary>
     ''' <remarks></remarks>
     Public Function GetSelectedValue() As String
-        Dim sVal As String
-
         Try
             ' SelectedItem is Nothing when no entry is selected, so Nothing is returned.
-            sVal = lstList.SelectedItem
-            Return sVal
+            Return lstList.SelectedItem
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
             Return Nothing
