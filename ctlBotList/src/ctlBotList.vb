@@ -108,7 +108,7 @@ Public Class ctlBotList
     Public Sub OpenReplace()
         Try
             Dim FileDialogBox As New OpenFileDialog()
-            Dim filename As String() = Nothing
+            Dim strSplit As String() = Nothing
             FileDialogBox.Filter = "TXT files (*.txt)|*.txt|All files (*.*)|*.*"
             FileDialogBox.FilterIndex = 1
 
@@ -120,8 +120,8 @@ Public Class ctlBotList
                 PopulateListbox(FileDialogBox.FileName, lstBots, True)
                 ' The last piece of the split path is the file name, e.g. "C:\lists\a.txt" gives
                 ' "a.txt" and a title like "Bots - a.txt (12)".
-                filename = FileDialogBox.FileName.Split("\"c, "/"c)
-                gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
+                strSplit = FileDialogBox.FileName.Split("\"c, "/"c)
+                gbBots.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
             If FileDialogBox.FileName <> "" Then _strInitialDirectory = IO.Path.GetDirectoryName(FileDialogBox.FileName)
@@ -137,9 +137,9 @@ Public Class ctlBotList
     Public Sub OpenReplace(ByVal strPath As String)
         Try
             PopulateListbox(strPath, lstBots, True)
-            Dim filename() As String
-            filename = strPath.Split("\"c, "/"c)
-            gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
+            Dim strSplit() As String
+            strSplit = strPath.Split("\"c, "/"c)
+            gbBots.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstBots.Items.Count & ")"
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
         End Try
@@ -149,7 +149,7 @@ Public Class ctlBotList
     Public Sub OpenAdd()
         Try
             Dim FileDialogBox As New OpenFileDialog()
-            Dim filename As String() = Nothing
+            Dim strSplit As String() = Nothing
             FileDialogBox.Filter = "TXT files (*.txt)|*.txt|All files (*.*)|*.*"
             FileDialogBox.FilterIndex = 1
 
@@ -159,8 +159,8 @@ Public Class ctlBotList
 
             If FileDialogBox.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 PopulateListbox(FileDialogBox.FileName, lstBots, False)
-                filename = FileDialogBox.FileName.Split("\"c, "/"c)
-                gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
+                strSplit = FileDialogBox.FileName.Split("\"c, "/"c)
+                gbBots.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
             ' Copies every list item into _strBotData, so the array holds old and appended lines
@@ -178,7 +178,7 @@ Public Class ctlBotList
         Try
             Dim SaveFileBox As New SaveFileDialog()
             Dim fs As System.IO.FileStream
-            Dim filename() As String = Nothing
+            Dim strSplit() As String = Nothing
             Dim i As Integer
 
             SaveFileBox.Filter = "TXT files (*.txt)|*.txt|All files (*.*)|*.*"
@@ -205,8 +205,8 @@ Public Class ctlBotList
                 ' Closing the writer first flushes its buffered text into the stream.
                 sw.Close()
                 fs.Close()
-                filename = SaveFileBox.FileName.Split("\"c, "/"c)
-                gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
+                strSplit = SaveFileBox.FileName.Split("\"c, "/"c)
+                gbBots.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstBots.Items.Count & ")"
             End If
 
             If SaveFileBox.FileName <> "" Then _strInitialDirectory = IO.Path.GetDirectoryName(SaveFileBox.FileName)
@@ -291,17 +291,17 @@ Public Class ctlBotList
         End Try
     End Function
 
-    Private Sub PopulateListbox(ByVal openFileDialog_filename As String, ByVal lstBox As ListBox, ByVal bAddReplace As Boolean)
+    Private Sub PopulateListbox(ByVal strFileName As String, ByVal lstBox As ListBox, ByVal bReplace As Boolean)
         Try
 
             Dim iCounter As Integer = 0
 
             Dim fs As System.IO.FileStream
-            fs = New System.IO.FileStream(openFileDialog_filename, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
+            fs = New System.IO.FileStream(strFileName, System.IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
             Dim sr As New System.IO.StreamReader(fs)
 
             ' True replaces the list, False appends to it.
-            If bAddReplace = True Then
+            If bReplace = True Then
                 lstBox.Items.Clear()
                 ReDim _strBotData(-1)
                 iCounter = 0
@@ -328,9 +328,9 @@ Public Class ctlBotList
 
     Private Sub openFile(ByVal strFileName As String)
         PopulateListbox(strFileName, lstBots, True)
-        Dim filename() As String
-        filename = strFileName.Split("\")
-        gbBots.Text = _strGroupName & " - " & filename(filename.Length - 1) & " (" & lstBots.Items.Count & ")"
+        Dim strSplit() As String
+        strSplit = strFileName.Split("\")
+        gbBots.Text = _strGroupName & " - " & strSplit(strSplit.Length - 1) & " (" & lstBots.Items.Count & ")"
         RaiseEvent OpenFileComplete()
     End Sub
 
